@@ -88,7 +88,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
             If g_blnAction2 = False AndAlso g_blnAction3 = False AndAlso g_blnAction4 = False AndAlso _
                g_blnAction5 = False AndAlso g_blnAction6 = False Then
                 Me.g_clsBatchProgress.ShowStatusMessage("処理終了！", True, True)
-                MessageBox2.DialogShow(Me, "チェックＯＫ！", cnsAppName, _
+                MessageBox2.DialogShow(Me, "チェックＯＫ！", g_cnsProgTitle, _
                                        MessageBoxButtons.OK, MessageBoxIcon.Information, _
                                        MessageBoxDefaultButton.Button1)
                 g_intReturnValue = 1
@@ -131,7 +131,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
 		Try
 			objSH = g_objWbk.Worksheets("設定")
 		Catch err As Exception
-			MessageBox2.DialogShow(Me, "設定シートが参照できません。" & vbNewLine & err.Message, cnsAppName, _
+			MessageBox2.DialogShow(Me, "設定シートが参照できません。" & vbNewLine & err.Message, g_cnsProgTitle, _
 								   MessageBoxButtons.OK, MessageBoxIcon.Error, _
 								   MessageBoxDefaultButton.Button1)
 			Return False
@@ -183,7 +183,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
 		' All problems from all sheets are shown together in one message, and no action runs if
 		' there are any.
 		If strMSG.Length <> 0 Then
-			MessageBox2.DialogShow(Me, strMSG, cnsAppName, _
+			MessageBox2.DialogShow(Me, strMSG, g_cnsProgTitle, _
 								   MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
 								   MessageBoxDefaultButton.Button1)
 			Return False
@@ -677,7 +677,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
             End Using
             FP_ActionMode2 = True
         Catch eb As Exception
-            MessageBox2.DialogShow(Me, eb.Message, cnsAppName, _
+            MessageBox2.DialogShow(Me, eb.Message, g_cnsProgTitle, _
                                    MessageBoxButtons.OK, MessageBoxIcon.Error, _
                                    MessageBoxDefaultButton.Button1)
             FP_ActionMode2 = False
@@ -879,7 +879,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
 				End With
 			Next
 		Catch e As Exception
-			MessageBox2.DialogShow(Me, e.Message, cnsAppName, _
+			MessageBox2.DialogShow(Me, e.Message, g_cnsProgTitle, _
 								   MessageBoxButtons.OK, MessageBoxIcon.Error, _
 								   MessageBoxDefaultButton.Button1)
 			Return False
@@ -899,7 +899,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
             End Using
             Return True
         Catch eb As Exception
-            MessageBox2.DialogShow(Me, eb.Message, cnsAppName, _
+            MessageBox2.DialogShow(Me, eb.Message, g_cnsProgTitle, _
                                    MessageBoxButtons.OK, MessageBoxIcon.Error, _
                                    MessageBoxDefaultButton.Button1)
             Return False
@@ -1023,7 +1023,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
 				End With
 			Next
 		Catch e As Exception
-			MessageBox2.DialogShow(Me, e.Message, cnsAppName, _
+			MessageBox2.DialogShow(Me, e.Message, g_cnsProgTitle, _
 								   MessageBoxButtons.OK, MessageBoxIcon.Error, _
 								   MessageBoxDefaultButton.Button1)
 			Return False
@@ -1050,7 +1050,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
             End Using
             Return True
         Catch eb As Exception
-            MessageBox2.DialogShow(Me, eb.Message, cnsAppName, _
+            MessageBox2.DialogShow(Me, eb.Message, g_cnsProgTitle, _
                                    MessageBoxButtons.OK, MessageBoxIcon.Error, _
                                    MessageBoxDefaultButton.Button1)
             Return False
@@ -1162,7 +1162,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
             Next
             FP_ActionMode5 = True
         Catch e As Exception
-            MessageBox2.DialogShow(Me, e.Message, cnsAppName, _
+            MessageBox2.DialogShow(Me, e.Message, g_cnsProgTitle, _
                                    MessageBoxButtons.OK, MessageBoxIcon.Error, _
                                    MessageBoxDefaultButton.Button1)
             FP_ActionMode5 = False
@@ -1193,7 +1193,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
             Next
             FP_ActionMode6 = True
         Catch e As Exception
-            MessageBox2.DialogShow(Me, e.Message, cnsAppName, _
+            MessageBox2.DialogShow(Me, e.Message, g_cnsProgTitle, _
                                    MessageBoxButtons.OK, MessageBoxIcon.Error, _
                                    MessageBoxDefaultButton.Button1)
             FP_ActionMode6 = False
@@ -1293,7 +1293,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
     End Property
     Public ReadOnly Property prpFormProgTitle() As String
         Get
-            prpFormProgTitle = cnsAppName
+            prpFormProgTitle = g_cnsProgTitle
         End Get
     End Property
 End Class

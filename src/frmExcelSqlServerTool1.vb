@@ -368,7 +368,7 @@ Public Class frmExcelSqlServerTool1
 
             ' The shortcut's COM object is released explicitly instead of waiting for garbage
             ' collection.
-            Runtime.InteropServices.Marshal.ReleaseComObject(objShortcut)
+            GP_ReleaseComObject(objShortcut)
         Catch ex As Exception
             strMessage = "デスクトップのショートカットの作成に失敗しました。" & vbCrLf & vbCrLf & ex.Message
             MessageBox2.DialogShow(Me, strMessage, g_cnsProgTitle,

@@ -54,4 +54,27 @@ Module modExcelSqlServerTool1
 
     '共通クラスのインスタンス生成
     Friend MessageBox2 As New clsMessageBox2R
+
+    '========================================================
+    ' 機能：メッセージに１行追加する(行の間に改行を入れる)
+    ' 引数：ARG1 - メッセージ
+    '       ARG2 - 追加する行
+    ' 戻値：なし
+    '--------------------------------------------------------
+    Friend Sub GP_AppendMessage(ByRef strMessage As String, ByVal strLine As String)
+        If strMessage.Length <> 0 Then
+            strMessage &= vbNewLine
+        End If
+        strMessage &= strLine
+    End Sub
+
+    '========================================================
+    ' 機能：プログレスバーに値を設定する(Minimum～Maximumの範囲に収める)
+    ' 引数：ARG1 - プログレスバー
+    '       ARG2 - 値
+    ' 戻値：なし
+    '--------------------------------------------------------
+    Friend Sub GP_SetProgressBarValue(ByVal objProgressBar As ProgressBar, ByVal intValue As Integer)
+        objProgressBar.Value = Math.Max(objProgressBar.Minimum, Math.Min(objProgressBar.Maximum, intValue))
+    End Sub
 End Module

@@ -1,0 +1,120 @@
+Imports System.IO
+Imports ClosedXML.Excel
+Imports ExcelSqlServerTool1
+
+' The forms share one message queue and the program's module fields, so tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>Answers every message box at once and keeps its text, so no test waits on a modal box.</summary>
+Friend Class RecordingMessageBox
+    Inherits clsMessageBox2R
+
+    Public ReadOnly Messages As New List(Of String)
+    Public Answer As DialogResult = DialogResult.Yes
+
+    Public Overrides Function DialogShow(objOwner As Object, strText As String, strCaption As String,
+                                         enmButtons As MessageBoxButtons, enmIcon As MessageBoxIcon,
+                                         enmDefaultButton As MessageBoxDefaultButton) As DialogResult
+        Messages.Add(strText)
+        Return If(enmButtons = MessageBoxButtons.OK, DialogResult.OK, Answer)
+    End Function
+
+    ''' <summary>The messages other than the confirmation that BTN_OK asks before it starts.</summary>
+    Public ReadOnly Property Reports As List(Of String)
+        Get
+            Return Messages.Where(Function(s) Not s.StartsWith("指定の条件で処理を開始します。")).ToList()
+        End Get
+    End Property
+End Class
+
+Friend Module TestSupport
+    Friend Function InstallRecorder() As RecordingMessageBox
+        Dim objRecorder As New RecordingMessageBox()
+        modExcelSqlServerTool1.MessageBox2 = objRecorder
+        Return objRecorder
+    End Function
+
+    ''' <summary>Runs the message loop until the condition holds, or fails after ten seconds.</summary>
+    Friend Sub PumpUntil(ByVal fnDone As Func(Of Boolean))
+        Dim datLimit As Date = Now.AddSeconds(10)
+        Do Until fnDone()
+            If Now > datLimit Then
+                Throw New TimeoutException("The form did not reach the expected state.")
+            End If
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    Friend Function NewFolder() As String
+        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "esst-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(strFolder)
+        Return strFolder
+    End Function
+
+    ''' <summary>A book made from the shipped template, as a user makes one.</summary>
+    Friend Function NewBook() As XLWorkbook
+        Return New XLWorkbook(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SQLテーブル定義(原紙).xltx"))
+    End Function
+
+    ''' <summary>
+    ''' Copies 原紙 to a table sheet and fills it. Each field is a row from row 5 on, written as
+    ''' "E=CODE,L=int,N=はい": column letter and value; values that read as numbers are stored as numbers.
+    ''' </summary>
+    Friend Function AddTable(ByVal objBook As XLWorkbook, ByVal strSheet As String, ByVal strDataBase As String,
+                             ByVal strTableName As String, ByVal strTableId As String,
+                             ByVal ParamArray strFields() As String) As IXLWorksheet
+        Dim objSheet As IXLWorksheet = objBook.Worksheet("原紙").CopyTo(strSheet)
+        objSheet.Cell("C1").Value = strDataBase
+        objSheet.Cell("C2").Value = strTableName
+        objSheet.Cell("C3").Value = strTableId
+        For intRow As Integer = 0 To strFields.Length - 1
+            For Each strPair As String In strFields(intRow).Split(","c)
+                Dim strParts() As String = strPair.Split("="c)
+                Dim dblNumber As Double
+                Dim objCell As IXLCell = objSheet.Cell(intRow + 5, strParts(0))
+                If Double.TryParse(strParts(1), dblNumber) Then
+                    objCell.Value = dblNumber
+                Else
+                    objCell.Value = strParts(1)
+                End If
+            Next
+        Next
+        Return objSheet
+    End Function
+
+    Friend Function SaveBook(ByVal objBook As XLWorkbook, Optional ByVal strName As String = "Book.xlsx") As String
+        Dim strPath As String = Path.Combine(NewFolder(), strName)
+        objBook.SaveAs(strPath)
+        objBook.Dispose()
+        Return strPath
+    End Function
+
+    ''' <summary>
+    ''' Runs the processing menu on the book as a user does: the dialog is shown, the actions are ticked
+    ''' and 処理開始 is pressed; the confirmation is answered Yes. Returns the menu's return value.
+    ''' </summary>
+    Friend Function RunMenu(ByVal strBook As String, ByVal blnActions() As Boolean,
+                            Optional ByVal strFilenames() As String = Nothing) As Integer
+        Using objDialog As New dlgExcelSqlServerTool1()
+            objDialog.prpBookFullname = strBook
+            AddHandler objDialog.Shown,
+                Sub()
+                    Dim objChecks() As CheckBox = {objDialog.CHK_ACTION2, objDialog.CHK_ACTION3, objDialog.CHK_ACTION4,
+                                                   objDialog.CHK_ACTION5, objDialog.CHK_ACTION6}
+                    For intIdx As Integer = 0 To blnActions.Length - 1
+                        objChecks(intIdx).Checked = blnActions(intIdx)
+                    Next
+                    If strFilenames IsNot Nothing Then
+                        objDialog.TXT_FILENAME1.Text = strFilenames(0)
+                        objDialog.TXT_FILENAME2.Text = strFilenames(1)
+                        objDialog.TXT_FILENAME3.Text = strFilenames(2)
+                    End If
+                    objDialog.BTN_OK.PerformClick()
+                    objDialog.Close()
+                End Sub
+            objDialog.ShowDialog()
+            Return objDialog.prpReturnValue
+        End Using
+    End Function
+End Module
