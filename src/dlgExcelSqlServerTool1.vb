@@ -170,6 +170,8 @@ Friend Class dlgExcelSqlServerTool1
          objdlgTool1.prpOmitKetasu = NUD_KETASU.Value
          With objdlgTool1
             .ShowDialog(Me)
+            ' The form is enabled again before Close below, which a disabled form ignores under Mono.
+            Me.Enabled = True
             ' Any value other than 1, including the dialog's initial state, counts as not
             ' finished.
             If .prpReturnValue <> 1 Then
@@ -179,14 +181,12 @@ Friend Class dlgExcelSqlServerTool1
                ' the previous setting.
                My.Settings.OmitKetasu = NUD_KETASU.Value
                g_intReturnValue = 1   '{1:正常終了}
-               ' Close does not end this method: the code below still re-enables the form and
-               ' hands Excel to GP_SuspendExcelProc, so that cleanup runs on success as well.
+               ' Close does not end this method: the code below still hands Excel to
+               ' GP_SuspendExcelProc, so that cleanup runs on success as well.
                Me.Close()
             End If
          End With
       End Using
-
-      Me.Enabled = True
 
       'Excelを閉じる
       Call modAboutExcel1.GP_SuspendExcelProc(objExcel, objWorkbook, Not blnRet, Not blnRet)

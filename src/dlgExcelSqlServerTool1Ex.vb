@@ -287,7 +287,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
 
                     strOBJ_NAME = FP_GetTextFromCell(.Cells(intGyoCnt, 14))
                     ' 値要求＝Ｐｒｉ－Ｋｅｙの場合、「はい」である事を確認する
-                    If .Cells(intGyoCnt, 6).Value <> 0 Then
+                    If Val(FP_GetTextFromCell(.Cells(intGyoCnt, 6))) <> 0 Then
                         If strOBJ_NAME <> "はい" AndAlso strOBJ_NAME <> "自動" Then
                             strMsgWork = strGyoName
                             strMsgWork &= "Pri-Key項目は値要求(NOT NULL)が必要です。"

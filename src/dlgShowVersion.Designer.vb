@@ -42,21 +42,21 @@ Partial Class dlgShowVersion
         '
         Me.LBL_VERSION.Location = New System.Drawing.Point(14, 44)
         Me.LBL_VERSION.Name = "LBL_VERSION"
-        Me.LBL_VERSION.Size = New System.Drawing.Size(334, 16)
+        Me.LBL_VERSION.Size = New System.Drawing.Size(334, 20)
         Me.LBL_VERSION.TabIndex = 1
         '
         'LBL_COPYRIGHT
         '
-        Me.LBL_COPYRIGHT.Location = New System.Drawing.Point(14, 64)
+        Me.LBL_COPYRIGHT.Location = New System.Drawing.Point(14, 66)
         Me.LBL_COPYRIGHT.Name = "LBL_COPYRIGHT"
-        Me.LBL_COPYRIGHT.Size = New System.Drawing.Size(334, 16)
+        Me.LBL_COPYRIGHT.Size = New System.Drawing.Size(334, 20)
         Me.LBL_COPYRIGHT.TabIndex = 2
         '
         'LBL_DESCRIPTION
         '
         Me.LBL_DESCRIPTION.BackColor = System.Drawing.Color.White
         Me.LBL_DESCRIPTION.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.LBL_DESCRIPTION.Location = New System.Drawing.Point(14, 88)
+        Me.LBL_DESCRIPTION.Location = New System.Drawing.Point(14, 90)
         Me.LBL_DESCRIPTION.Name = "LBL_DESCRIPTION"
         Me.LBL_DESCRIPTION.Size = New System.Drawing.Size(334, 60)
         Me.LBL_DESCRIPTION.TabIndex = 3

@@ -92,14 +92,17 @@ Friend Module TestSupport
 
     ''' <summary>
     ''' Runs the processing menu on the book as a user does: the dialog is shown, the actions are ticked
-    ''' and 処理開始 is pressed; the confirmation is answered Yes. Returns the menu's return value.
+    ''' and 処理開始 is pressed; the confirmation is answered Yes. The menu must close itself exactly when
+    ''' it returns 1. Returns the menu's return value.
     ''' </summary>
     Friend Function RunMenu(ByVal strBook As String, ByVal blnActions() As Boolean,
-                            Optional ByVal strFilenames() As String = Nothing) As Integer
+                            Optional ByVal strFilenames() As String = Nothing, Optional ByVal intKetasu As Integer = 0) As Integer
         Using objDialog As New dlgExcelSqlServerTool1()
+            Dim blnClosedItself As Boolean
             objDialog.prpBookFullname = strBook
             AddHandler objDialog.Shown,
                 Sub()
+                    objDialog.NUD_KETASU.Value = intKetasu
                     Dim objChecks() As CheckBox = {objDialog.CHK_ACTION2, objDialog.CHK_ACTION3, objDialog.CHK_ACTION4,
                                                    objDialog.CHK_ACTION5, objDialog.CHK_ACTION6}
                     For intIdx As Integer = 0 To blnActions.Length - 1
@@ -111,10 +114,93 @@ Friend Module TestSupport
                         objDialog.TXT_FILENAME3.Text = strFilenames(2)
                     End If
                     objDialog.BTN_OK.PerformClick()
+                    blnClosedItself = Not objDialog.Visible
                     objDialog.Close()
                 End Sub
             objDialog.ShowDialog()
+            Assert.Equal(objDialog.prpReturnValue = 1, blnClosedItself)
             Return objDialog.prpReturnValue
         End Using
+    End Function
+
+    ''' <summary>Shows the form and runs the message loop until its Shown handlers have run.</summary>
+    Friend Sub ShowAndWait(ByVal objForm As Form)
+        Dim blnShown As Boolean
+        AddHandler objForm.Shown, Sub() blnShown = True
+        objForm.Show()
+        PumpUntil(Function() blnShown)
+    End Sub
+End Module
+
+''' <summary>
+''' Acts on the first visible T on every tick while the program holds it open (a modal dialog), once
+''' fnReady says so. A dialog still open five seconds after it appeared is closed, so that no test hangs.
+''' </summary>
+Friend Class DialogDriver(Of T As Form)
+    Implements IDisposable
+
+    Private ReadOnly m_objTimer As New Timer() With {.Interval = 50}
+    Public Seen As T
+    Public ForcedClose As Boolean
+
+    Friend Sub New(ByVal fnReady As Func(Of T, Boolean), ByVal actOnForm As Action(Of T))
+        Dim datLimit As Date
+        Dim blnBusy As Boolean
+        AddHandler m_objTimer.Tick,
+            Sub()
+                Dim objForm As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                If objForm Is Nothing OrElse blnBusy Then
+                    Return
+                End If
+                If Seen Is Nothing Then
+                    Seen = objForm
+                    datLimit = Now.AddSeconds(5)
+                End If
+                If Now > datLimit Then
+                    ForcedClose = True
+                    objForm.Close()
+                ElseIf fnReady(objForm) Then
+                    blnBusy = True
+                    actOnForm(objForm)
+                    blnBusy = False
+                End If
+            End Sub
+        m_objTimer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_objTimer.Dispose()
+    End Sub
+End Class
+
+Friend Module Books
+    ''' <summary>
+    ''' Two table sheets (a two-level Pri-Key, an index, 自動, 初期値, decimal and MAX types, a schema
+    ''' owner, a collation, a ※シングル note) and a hidden table sheet that every action skips.
+    ''' </summary>
+    Friend Function GoodBook() As String
+        Dim objBook = NewBook()
+        Dim objSheet = AddTable(objBook, "社員", "SalesDB", "社員マスタ", "M_SHAIN",
+                                "B=会社コード,E=KAISHA_CD,F=1,L=char,M=4,N=はい,Q=※シングルコーテーション",
+                                "B=社員番号,E=SHAIN_NO,F=2,G=1,L=int,N=はい",
+                                "B=社員名,E=SHAIN_NM,G=2,L=nvarchar,M=40,N=いいえ,R=Japanese_CI_AS",
+                                "B=給与,E=KYUYO,L=decimal,M=10,N=初期値,O=2",
+                                "B=退職,E=TAISHOKU_FLG,L=bit,N=はい",
+                                "B=写真,E=PHOTO,L=varbinary(MAX),N=いいえ",
+                                "B=備考,E=BIKO,L=nvarchar(MAX),N=いいえ")
+        objSheet.Cell("E1").Value = "スキーマ"
+        objSheet.Cell("F1").Value = "hr"
+        objSheet.PageSetup.AddHorizontalPageBreak(40)
+        AddTable(objBook, "ログ", "SalesDB", "操作ログ", "T_LOG",
+                 "B=ログ番号,E=LOG_ID,F=1,L=bigint,N=自動",
+                 "B=登録日,E=INS_DATE,L=datetime,N=初期値",
+                 "B=更新日時,E=UPD_TIME,L=datetime,N=はい")
+        AddTable(objBook, "旧", "OldDB", "旧テーブル", "OLD", "B=旧,E=OLD_ID,L=int").Hide()
+        Return SaveBook(objBook)
+    End Function
+
+    ''' <summary>The lines of a file that an action wrote beside the book.</summary>
+    Friend Function OutputLines(ByVal strBook As String, ByVal strName As String) As String()
+        Return File.ReadAllLines(Path.Combine(Path.GetDirectoryName(strBook), strName), System.Text.Encoding.Default)
     End Function
 End Module
