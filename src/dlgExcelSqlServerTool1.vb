@@ -329,6 +329,8 @@ Friend Class dlgExcelSqlServerTool1
    ' strExtension :[INOUT]'.XXX'拡張子を取得(英大文字)
    '[戻値] Boolean：   True正常 False不正
    Private Function FP_CheckFilename(ByVal strFilename As String, ByRef strExtension As String) As Boolean
+      '不正な文字を含む名前も拡張子を返す(呼び出し元は拡張子の有無でメッセージを選ぶ)
+      strExtension = If(strFilename.Contains("."), strFilename.Substring(strFilename.LastIndexOf("."c)).ToUpper, String.Empty)
       'Windows不許可文字
       If strFilename.Contains("\") OrElse strFilename.Contains("/") OrElse strFilename.Contains(":") OrElse
          strFilename.Contains("*") OrElse strFilename.Contains("?") OrElse strFilename.Contains(ControlChars.Quote) OrElse
