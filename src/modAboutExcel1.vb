@@ -37,7 +37,6 @@ Friend Module modAboutExcel1
             If objExcel IsNot Nothing Then
                 objExcel.Quit()
             End If
-            GP_ReleaseComObject(objWorkbook)
             GP_ReleaseComObject(objExcel)
             Return False
         End Try

@@ -9,7 +9,7 @@ Imports System.Runtime.InteropServices
 Imports ClosedXML.Excel
 
 Namespace Excel
-    <ComVisible(True), ProgId("Excel.Application")>
+    <ProgId("Excel.Application")>
     Public Class Application
         Private ReadOnly m_lstBooks As New List(Of Workbook)
 
