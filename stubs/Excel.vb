@@ -201,11 +201,14 @@ Namespace Excel
             End Get
         End Property
 
+        ' Keeps the AutoFilter on its range with no criteria, and shows its rows again.
         Public Sub ShowAllData()
-            For intCol As Integer = 1 To Sheet.AutoFilter.Range.ColumnCount()
-                Sheet.AutoFilter.Column(intCol).Clear(False)
+            Dim objRange As IXLRange = Sheet.AutoFilter.Range
+            Sheet.AutoFilter.IsEnabled = False
+            objRange.SetAutoFilter()
+            For Each objRow As IXLRangeRow In objRange.Rows()
+                objRow.WorksheetRow().Unhide()
             Next
-            Sheet.AutoFilter.Reapply()
         End Sub
 
         Public ReadOnly Property PageSetup As PageSetup

@@ -195,7 +195,11 @@ Public Class ExcelJobTests
             Assert.Equal(6.0, objSheet.Cell(11, 1).Value.GetNumber())
             ' The manual break after row 40 ends the print area; without one it runs 60 rows past the data.
             Assert.Equal("$A$5:$Q$40", objSheet.PageSetup.PrintAreas.Single().RangeAddress.ToStringFixed())
-            Assert.Equal("$A$5:$Q$67", objBook.Worksheet("ログ").PageSetup.PrintAreas.Single().RangeAddress.ToStringFixed())
+            Dim objLog = objBook.Worksheet("ログ")
+            Assert.Equal("$A$5:$Q$67", objLog.PageSetup.PrintAreas.Single().RangeAddress.ToStringFixed())
+            ' The filter is cleared first, so the rows it hid are numbered and shown.
+            Assert.Equal("ROW()-5", objLog.Cell(7, 1).FormulaR1C1)
+            Assert.False(objLog.Row(7).IsHidden)
             Assert.False(objBook.Worksheet("旧").Cell(5, 1).HasFormula)
             Assert.Equal(XLSheetViewOptions.Normal, objSheet.SheetView.View)
         End Using

@@ -176,7 +176,8 @@ End Class
 Friend Module Books
     ''' <summary>
     ''' Two table sheets (a two-level Pri-Key, an index, 自動, 初期値, decimal and MAX types, a schema
-    ''' owner, a collation, a ※シングル note) and a hidden table sheet that every action skips.
+    ''' owner, a collation, a ※シングル note; ログ filtered to its first row) and a hidden table sheet
+    ''' that every action skips.
     ''' </summary>
     Friend Function GoodBook() As String
         Dim objBook = NewBook()
@@ -194,7 +195,7 @@ Friend Module Books
         AddTable(objBook, "ログ", "SalesDB", "操作ログ", "T_LOG",
                  "B=ログ番号,E=LOG_ID,F=1,L=bigint,N=自動",
                  "B=登録日,E=INS_DATE,L=datetime,N=初期値",
-                 "B=更新日時,E=UPD_TIME,L=datetime,N=はい")
+                 "B=更新日時,E=UPD_TIME,L=datetime,N=はい").Range("A4:P7").SetAutoFilter().Column(12).EqualTo("bigint")
         AddTable(objBook, "旧", "OldDB", "旧テーブル", "OLD", "B=旧,E=OLD_ID,L=int").Hide()
         Return SaveBook(objBook)
     End Function
