@@ -109,16 +109,11 @@ Namespace Excel
             End Get
         End Property
 
-        ' A name or a 1-based position; a missing sheet fails as in Excel.
+        ' The sheet of that name; a missing sheet fails as in Excel.
         Default Public ReadOnly Property Item(ByVal Index As Object) As Worksheet
             Get
                 Dim objSheet As IXLWorksheet = Nothing
-                If TypeOf Index Is String Then
-                    m_objBook.Worksheets.TryGetWorksheet(CStr(Index), objSheet)
-                ElseIf CInt(Index) >= 1 AndAlso CInt(Index) <= Count Then
-                    objSheet = m_objBook.Worksheet(CInt(Index))
-                End If
-                If objSheet Is Nothing Then
+                If Not m_objBook.Worksheets.TryGetWorksheet(CStr(Index), objSheet) Then
                     Throw New COMException("Subscript out of range: " & Convert.ToString(Index))
                 End If
                 Return New Worksheet(m_objApp, objSheet)
