@@ -12,7 +12,7 @@ Public Class ExcelJobTests
         Dim strBook = GoodBook()
         Assert.Equal(1, RunMenu(strBook, None))
         Assert.Equal({"チェックＯＫ！"}, objRecorder.Reports)
-        Assert.Equal({"Book.xlsx"}, Directory.GetFiles(Path.GetDirectoryName(strBook)).Select(AddressOf Path.GetFileName))
+        Assert.Equal({"Book.xlsx"}, FilesBeside(strBook))
     End Sub
 
     <Fact>
@@ -74,7 +74,7 @@ Public Class ExcelJobTests
              "別DB：テーブルID「M_A」が重複しています。"},
             Assert.Single(objRecorder.Reports).Split({vbNewLine}, StringSplitOptions.None))
         ' No action ran: nothing was written and the book is unchanged.
-        Assert.Equal({"Book.xlsx"}, Directory.GetFiles(Path.GetDirectoryName(strBook)).Select(AddressOf Path.GetFileName))
+        Assert.Equal({"Book.xlsx"}, FilesBeside(strBook))
     End Sub
 
     <Fact>

@@ -22,7 +22,7 @@ Public Class ProcessingMenuTests
                      "「VB.NET用項目定義テーブルファイル名」に不正な文字が含まれています。",
                      Refusal(strBook, "a*b.sql", "c:d.vb", "Fields.bas"))
         Assert.Equal("出力するファイル名が重複しています。", Refusal(strBook, "Create.sql", "Same.txt", "Same.txt"))
-        Assert.Equal({"Book.xlsx"}, Directory.GetFiles(Path.GetDirectoryName(strBook)).Select(AddressOf Path.GetFileName))
+        Assert.Equal({"Book.xlsx"}, FilesBeside(strBook))
     End Sub
 
     <Fact>
@@ -50,8 +50,7 @@ Public Class ProcessingMenuTests
         Assert.Equal(0, RunMenu(strBook, {True, True, False, True, False}, Nothing, 8))
 
         Assert.Single(objRecorder.Reports)
-        Dim strFolder = Path.GetDirectoryName(strBook)
-        Assert.Equal({"Book.xlsx", "CreateTable.sql"}, Directory.GetFiles(strFolder).Select(AddressOf Path.GetFileName).OrderBy(Function(s) s, StringComparer.Ordinal))
+        Assert.Equal({"Book.xlsx", "CreateTable.sql"}, FilesBeside(strBook))
         Assert.Equal(datWritten, File.GetLastWriteTimeUtc(strBook))
         Assert.NotEqual(8, Global.ExcelSqlServerTool1.My.Settings.OmitKetasu)
     End Sub

@@ -200,6 +200,11 @@ Friend Module Books
         Return SaveBook(objBook)
     End Function
 
+    ''' <summary>The names of the files in the book's folder, in ordinal order.</summary>
+    Friend Function FilesBeside(ByVal strBook As String) As IEnumerable(Of String)
+        Return Directory.GetFiles(Path.GetDirectoryName(strBook)).Select(AddressOf Path.GetFileName).OrderBy(Function(s) s, StringComparer.Ordinal)
+    End Function
+
     ''' <summary>The lines of a file that an action wrote beside the book.</summary>
     Friend Function OutputLines(ByVal strBook As String, ByVal strName As String) As String()
         Return File.ReadAllLines(Path.Combine(Path.GetDirectoryName(strBook), strName), System.Text.Encoding.Default)
