@@ -80,7 +80,7 @@ Public Class ExcelJobTests
     <Fact>
     Public Sub ScriptHasUseCreateTablePrimaryKeyAndIndexes()
         InstallRecorder()
-        Dim strBook = GoodBook()
+        Dim strBook = GoodBook("B=区分,E=KBN,L=char,M=2,N=初期値")
         Assert.Equal(1, RunMenu(strBook, {True, False, False, False, False}, {"Tables.sql", "", ""}))
 
         Dim strLines = OutputLines(strBook, "Tables.sql").Select(Function(s) Regex.Replace(s, "日付: .*? \*", "日付: <now> *"))
@@ -97,6 +97,7 @@ Public Class ExcelJobTests
              vbTab & "[TAISHOKU_FLG] [bit] NOT NULL,",
              vbTab & "[PHOTO] [varbinary](max) NULL,",
              vbTab & "[BIKO] [nvarchar](max) NULL,",
+             vbTab & "[KBN] [char](2) NOT NULL DEFAULT '',",
              " CONSTRAINT [PK_M_SHAIN] PRIMARY KEY CLUSTERED (",
              vbTab & "[KAISHA_CD] ASC,",
              vbTab & "[SHAIN_NO] ASC",

@@ -177,18 +177,18 @@ Friend Module Books
     ''' <summary>
     ''' Two table sheets (a two-level Pri-Key, an index, 自動, 初期値, decimal and MAX types, a schema
     ''' owner, a collation, a ※シングル note; ログ filtered to its first row) and a hidden table sheet
-    ''' that every action skips.
+    ''' that every action skips. strMoreFields are appended to 社員.
     ''' </summary>
-    Friend Function GoodBook() As String
+    Friend Function GoodBook(ByVal ParamArray strMoreFields() As String) As String
         Dim objBook = NewBook()
         Dim objSheet = AddTable(objBook, "社員", "SalesDB", "社員マスタ", "M_SHAIN",
-                                "B=会社コード,E=KAISHA_CD,F=1,L=char,M=4,N=はい,Q=※シングルコーテーション",
+                                {"B=会社コード,E=KAISHA_CD,F=1,L=char,M=4,N=はい,Q=※シングルコーテーション",
                                 "B=社員番号,E=SHAIN_NO,F=2,G=1,L=int,N=はい",
                                 "B=社員名,E=SHAIN_NM,G=2,L=nvarchar,M=40,N=いいえ,R=Japanese_CI_AS",
                                 "B=給与,E=KYUYO,L=decimal,M=10,N=初期値,O=2",
                                 "B=退職,E=TAISHOKU_FLG,L=bit,N=はい",
                                 "B=写真,E=PHOTO,L=varbinary(MAX),N=いいえ",
-                                "B=備考,E=BIKO,L=nvarchar(MAX),N=いいえ")
+                                "B=備考,E=BIKO,L=nvarchar(MAX),N=いいえ"}.Concat(strMoreFields).ToArray())
         objSheet.Cell("E1").Value = "スキーマ"
         objSheet.Cell("F1").Value = "hr"
         objSheet.PageSetup.AddHorizontalPageBreak(40)
