@@ -277,12 +277,12 @@ Friend Class dlgExcelSqlServerTool1
 
       '一般チェック② 相関チェック①入力項目間の相関チェック：出力制御する各ファイルの重複チェック
       If strMsg.Length = 0 Then
-         ' Compares the pairs (0,1), (0,2) and (1,2). For example, FieldsTable.txt entered for
-         ' both VB.NET and VBA matches at (1,2).
+         ' Compares the pairs (0,1), (0,2) and (1,2), ignoring letter case as Windows file names do.
+         ' For example, FieldsTable.txt and fieldstable.TXT entered for VB.NET and VBA match at (1,2).
          For i As Integer = 0 To 1
             For j As Integer = i + 1 To 2
                If strFileMojis(j).Length <> 0 Then
-                  If strFileMojis(j) = strFileMojis(i) Then
+                  If strFileMojis(j).ToUpper = strFileMojis(i).ToUpper Then
                      GP_AppendMessage(strMsg, "出力するファイル名が重複しています。")
                   End If
                End If
