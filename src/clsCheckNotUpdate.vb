@@ -48,6 +48,7 @@ Friend Class clsCheckNotUpdate
 
 			'remove_handler
 			GP_ControlsRemoveHandler(g_objOwnerForm)
+			RemoveHandler CType(g_objOwnerForm, Form).FormClosing, AddressOf Form_FormClosing
 			'release others
 			g_objOwnerForm = Nothing
 		End If
