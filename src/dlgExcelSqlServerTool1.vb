@@ -127,7 +127,7 @@ Friend Class dlgExcelSqlServerTool1
          Dim objFI As IO.FileInfo = New IO.FileInfo(g_strBookFullname)
          Dim datLastWriteTime As DateTime = objFI.LastWriteTime
       Catch ex As Exception
-         MessageBox2.DialogShow(Me, "ファイルが参照できません。" + vbNewLine + ex.Message, "ExcelSQLServerツール", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+         MessageBox2.DialogShow(Me, "ファイルが参照できません。" + vbNewLine + ex.Message, g_cnsProgTitle, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
          Exit Sub
       End Try
 
@@ -136,7 +136,7 @@ Friend Class dlgExcelSqlServerTool1
       strQuestion = "指定の条件で処理を開始します。"
       strQuestion += vbNewLine + "よろしいですね？"
       strQuestion += vbNewLine + vbNewLine + "※処理中はExcelを操作しないで下さい。"
-      If MessageBox2.DialogShow(Me, strQuestion, "ExcelSQLServerツール", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
+      If MessageBox2.DialogShow(Me, strQuestion, g_cnsProgTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
       Else
          Exit Sub
       End If
@@ -164,9 +164,9 @@ Friend Class dlgExcelSqlServerTool1
          objdlgTool1.prpAction5 = CHK_ACTION5.Checked
          objdlgTool1.prpAction6 = CHK_ACTION6.Checked
          ' Names are trimmed the same way FP_CheckForm validated them.
-         objdlgTool1.prpFilename1 = TXT_FILENAME1.Text.ToString.Trim()
-         objdlgTool1.prpFilename2 = TXT_FILENAME2.Text.ToString.Trim()
-         objdlgTool1.prpFilename3 = TXT_FILENAME3.Text.ToString.Trim()
+         objdlgTool1.prpFilename1 = TXT_FILENAME1.Text.Trim()
+         objdlgTool1.prpFilename2 = TXT_FILENAME2.Text.Trim()
+         objdlgTool1.prpFilename3 = TXT_FILENAME3.Text.Trim()
          objdlgTool1.prpOmitKetasu = NUD_KETASU.Value
          With objdlgTool1
             .ShowDialog(Me)
@@ -201,18 +201,17 @@ Friend Class dlgExcelSqlServerTool1
       Dim strFName As String = String.Empty
       Dim strFEXT As String = String.Empty
       '出力するファイルの重複チェック用
-      Dim strFileCHECK As String = "「テーブル作成スクリプトファイル名」"
       ' Slot 0 is the SQL script, 1 the VB.NET file and 2 the VBA file. A slot stays empty when
       ' its action is off, so an empty slot never counts as a duplicate.
-      Dim strFileMojis(0 To 2) As String
-      strFileMojis(0) = String.Empty
-      strFileMojis(1) = String.Empty
-      strFileMojis(2) = String.Empty
+      Dim strFileNames(0 To 2) As String
+      strFileNames(0) = String.Empty
+      strFileNames(1) = String.Empty
+      strFileNames(2) = String.Empty
 
       '一般チェック①必須項目は入っているか/桁数、バイト数：
       If CHK_ACTION2.Checked Then
-         strTitle = strFileCHECK
-         strFName = TXT_FILENAME1.Text.ToString.Trim
+         strTitle = "「テーブル作成スクリプトファイル名」"
+         strFName = TXT_FILENAME1.Text.Trim
          If strFName.Length = 0 Then
             GP_AppendMessage(strMsg, strTitle & "が指定されていません。")
          Else
@@ -227,14 +226,14 @@ Friend Class dlgExcelSqlServerTool1
                If strFEXT <> ".SQL" AndAlso strFEXT <> ".TXT" Then
                   GP_AppendMessage(strMsg, strTitle & "の拡張子が不正です。")
                Else
-                  strFileMojis(0) = strFName
+                  strFileNames(0) = strFName
                End If
             End If
          End If
       End If
       If CHK_ACTION3.Checked Then
          strTitle = "「VB.NET用項目定義テーブルファイル名」"
-         strFName = TXT_FILENAME2.Text.ToString.Trim
+         strFName = TXT_FILENAME2.Text.Trim
          If strFName.Length = 0 Then
             GP_AppendMessage(strMsg, strTitle & "が指定されていません。")
          Else
@@ -248,14 +247,14 @@ Friend Class dlgExcelSqlServerTool1
                If strFEXT <> ".VB" AndAlso strFEXT <> ".TXT" Then
                   GP_AppendMessage(strMsg, strTitle & "の拡張子が不正です。")
                Else
-                  strFileMojis(1) = strFName
+                  strFileNames(1) = strFName
                End If
             End If
          End If
       End If
       If CHK_ACTION4.Checked Then
          strTitle = "「VBA用項目定義テーブルファイル名」"
-         strFName = TXT_FILENAME3.Text.ToString.Trim
+         strFName = TXT_FILENAME3.Text.Trim
          If strFName.Length = 0 Then
             GP_AppendMessage(strMsg, strTitle & "が指定されていません。")
          Else
@@ -269,7 +268,7 @@ Friend Class dlgExcelSqlServerTool1
                If strFEXT <> ".BAS" AndAlso strFEXT <> ".TXT" Then
                   GP_AppendMessage(strMsg, strTitle & "の拡張子が不正です。")
                Else
-                  strFileMojis(2) = strFName
+                  strFileNames(2) = strFName
                End If
             End If
          End If
@@ -281,8 +280,8 @@ Friend Class dlgExcelSqlServerTool1
          ' For example, FieldsTable.txt and fieldstable.TXT entered for VB.NET and VBA match at (1,2).
          For i As Integer = 0 To 1
             For j As Integer = i + 1 To 2
-               If strFileMojis(j).Length <> 0 Then
-                  If strFileMojis(j).ToUpper = strFileMojis(i).ToUpper Then
+               If strFileNames(j).Length <> 0 Then
+                  If strFileNames(j).ToUpper = strFileNames(i).ToUpper Then
                      GP_AppendMessage(strMsg, "出力するファイル名が重複しています。")
                   End If
                End If
@@ -292,7 +291,7 @@ Friend Class dlgExcelSqlServerTool1
 
       'エラーがあれば表示する
       If strMsg.Length <> 0 Then
-         MessageBox2.DialogShow(Me, strMsg, "ExcelSQLServerツール", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+         MessageBox2.DialogShow(Me, strMsg, g_cnsProgTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
          Return False
       End If
 
@@ -367,7 +366,7 @@ Friend Class dlgExcelSqlServerTool1
 
    Public ReadOnly Property prpFormProgTitle() As String
       Get
-         Return "ExcelSQLServerツール"
+         Return g_cnsProgTitle
       End Get
    End Property
 #End Region
