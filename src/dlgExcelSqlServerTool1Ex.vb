@@ -125,11 +125,11 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
         Dim tblTableID(-1) As g_typTableID
 
         Dim objSH As Object = Nothing
-        Dim intGyoCount As Integer = 0
+        Dim intSheetCount As Integer = 0
         ' データベース名指定位置の取得
-		g_clsBatchProgress.ShowProgressValue(intGyoCount, True, True)
+		g_clsBatchProgress.ShowProgressValue(intSheetCount, True, True)
 		Try
-			objSH = g_objWbk.Worksheets("設定")
+			objSH = g_objWbk.Worksheets(g_cnsSH0)
 		Catch err As Exception
 			MessageBox2.DialogShow(Me, "設定シートが参照できません。" & vbNewLine & err.Message, g_cnsProgTitle, _
 								   MessageBoxButtons.OK, MessageBoxIcon.Error, _
@@ -154,10 +154,10 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
                         ' numeric, E "○" means it takes decimal digits, and H holds the default
                         ' value. Column D is NotNull unless it holds "×", so a blank D counts as
                         ' NotNull.
-                        .UseSize = (FP_GetTextFromCell(objSH.Cells(intGyoIdx, 2)) = "○")
-                        .Numeric = (FP_GetTextFromCell(objSH.Cells(intGyoIdx, 3)) = "○")
-                        .NotNull = (FP_GetTextFromCell(objSH.Cells(intGyoIdx, 4)) <> "×")
-                        .UseAfinite = (FP_GetTextFromCell(objSH.Cells(intGyoIdx, 5)) = "○")
+                        .UseSize = (FP_GetTextFromCell(objSH.Cells(intGyoIdx, 2)) = g_cnsMaru)
+                        .Numeric = (FP_GetTextFromCell(objSH.Cells(intGyoIdx, 3)) = g_cnsMaru)
+                        .NotNull = (FP_GetTextFromCell(objSH.Cells(intGyoIdx, 4)) <> g_cnsBatsu)
+                        .UseAfinite = (FP_GetTextFromCell(objSH.Cells(intGyoIdx, 5)) = g_cnsMaru)
                         .DefaultValue = FP_GetTextFromCell(objSH.Cells(intGyoIdx, 8))
 
                     End With
@@ -170,12 +170,12 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
         ' Cleared so the first checked sheet sets the database name for this run.
         g_strDataBaseID = String.Empty
         For Each objSH In g_objWbk.Worksheets
-            intGyoCount = intGyoCount + 1
-			g_clsBatchProgress.ShowProgressValue(intGyoCount, "登録シートチェック中．．．．" & objSH.Name, True, True)
+            intSheetCount = intSheetCount + 1
+			g_clsBatchProgress.ShowProgressValue(intSheetCount, "登録シートチェック中．．．．" & objSH.Name, True, True)
 			With objSH
 				' The 設定 and 原紙 sheets and hidden sheets are never treated as table definitions.
 				' The same filter appears in every action.
-				If .Name <> "設定" AndAlso .Name <> "原紙" AndAlso .Visible = True Then
+				If .Name <> g_cnsSH0 AndAlso .Name <> g_cnsSH1 AndAlso .Visible = True Then
 					GP_CheckSheet(objSH, strMSG, strDataBaseID, tblTableID)
 				End If
 			End With
@@ -199,7 +199,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
         Dim strColWork() As String = {"$E$", "$F$", "$G$", "$H$", "$I$", "$J$", "$K$", "$L$", "$M$", "$N$", "$O$"}
         Dim intMAX As Integer
         Dim strOBJ_NAME As String
-        Dim intNumeric As Integer = 0
+        Dim intAutoCount As Integer = 0
         Dim strVALUE As String
         Dim strMsgWork As String
         Dim strGyoName As String
@@ -225,7 +225,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
 		Dim intLvlInt As Integer
         Dim intLvlCnt As Integer
         '動的配列作成
-		Dim intPriKey_Renban(-1) As String
+		Dim tblFieldID(-1) As String
         Dim intLvlDuplicate(-1) As Integer
 		With objSH
 			' 項目式の取得
@@ -255,29 +255,29 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
                         blnError = True
                     Else
                         'フィールドＩＤが重複していないかのチェック
-                        For intLvlCnt = 0 To intPriKey_Renban.GetUpperBound(0)
+                        For intLvlCnt = 0 To tblFieldID.GetUpperBound(0)
                             ' Field IDs are compared in lower case, so "Code" and "CODE" count as
                             ' duplicates. Every ID is stored even after a duplicate is found, so a
                             ' third copy is reported again.
-                            If intPriKey_Renban(intLvlCnt) = strOBJ_NAME.ToLower() Then
+                            If tblFieldID(intLvlCnt) = strOBJ_NAME.ToLower() Then
                                 Exit For
                             End If
                         Next
-                        If intLvlCnt <= intPriKey_Renban.GetUpperBound(0) Then
+                        If intLvlCnt <= tblFieldID.GetUpperBound(0) Then
                             '項目ID重複！
                             strMsgWork = strGyoName
                             strMsgWork &= "フィールドID「" & strOBJ_NAME & "」が重複しています。"
                             GP_AppendMessage(strMSG, strMsgWork)
                             blnError = True
                         End If
-                        ReDim Preserve intPriKey_Renban(intPriKey_Renban.GetUpperBound(0) + 1)
-                        intPriKey_Renban(intPriKey_Renban.GetUpperBound(0)) = strOBJ_NAME.ToLower()
+                        ReDim Preserve tblFieldID(tblFieldID.GetUpperBound(0) + 1)
+                        tblFieldID(tblFieldID.GetUpperBound(0)) = strOBJ_NAME.ToLower()
                     End If
 
 					' 項目名に「，」が含まれていないかのチェック
 					For intColCnt = 2 To 4
 						strOBJ_NAME = FP_GetTextFromCell(.Cells(intGyoCnt, intColCnt))
-                        If strOBJ_NAME.Contains(",") Then
+                        If strOBJ_NAME.Contains(g_cnsCOM) Then
                             strMsgWork = strGyoName
                             strMsgWork &= "項目名称にカンマは使えません。"
                             GP_AppendMessage(strMSG, strMsgWork)
@@ -342,18 +342,18 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
                             If g_tblFieldType(i).NotNull = True Then
                                 ' "-" is treated the same as an empty 値要求 for types that require
                                 ' one.
-                                If strVALUE.Length = 0 OrElse strVALUE = "-" Then
+                                If strVALUE.Length = 0 OrElse strVALUE = g_cnsNA Then
                                     strMsgWork = strGyoName
                                     strMsgWork &= "値要求が指定されていません。"
                                     GP_AppendMessage(strMSG, strMsgWork)
                                     blnError = True
                                 ElseIf strVALUE = "自動" Then
                                     If g_tblFieldType(i).Numeric = True Then
-                                        ' intNumeric counts "自動" across the whole sheet. Only one
+                                        ' intAutoCount counts "自動" across the whole sheet. Only one
                                         ' IDENTITY column is allowed per table, and it must be of
                                         ' a numeric type.
-                                        intNumeric += 1
-                                        If intNumeric > 1 Then
+                                        intAutoCount += 1
+                                        If intAutoCount > 1 Then
                                             strMsgWork = strGyoName
                                             strMsgWork &= "｢自動｣は１項目のみ指定できます。"
                                             GP_AppendMessage(strMSG, strMsgWork)
@@ -668,7 +668,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
 					intSheetCount = intSheetCount + 1
 					g_clsBatchProgress.ShowProgressValue(intSheetCount, "テーブル作成スクリプト出力中．．．．" & objSH.Name, True, True)
 					With objSH
-						If .Name <> "設定" AndAlso .Name <> "原紙" AndAlso .Visible = True Then
+						If .Name <> g_cnsSH0 AndAlso .Name <> g_cnsSH1 AndAlso .Visible = True Then
 							Call GP_ActionMode2_SUB(objSW, objSH, strTimeStamp)
 						End If
                     End With
@@ -684,26 +684,24 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
         End Try
     End Function
     Private Sub GP_ActionMode2_SUB(ByRef objSW As StreamWriter, ByRef objSH As Object, ByVal strTimeStamp As String)
-        Dim objSHWork As Object = objSH
         Dim strOwner As String = "dbo"
         Dim strTableID As String
         Dim intColCnt As Integer
-        Dim intPriCnt As Integer
+        Dim intRowMax As Integer
 
         Dim intLevelCount(11) As Integer
         Dim intLevel As Integer
-        Dim strLevel As String
 
         Dim strKeizoku As String
         Dim strOBJ_NAME As String
         Dim strVALUE As String
-        Dim intGyoCnt As Integer
-        Dim intMemoCnt As Integer
+        Dim intTypeIdx As Integer
+        Dim intGyoIdx As Integer
         ' The owner defaults to dbo and is taken from F1 only when E1 reads スキーマ.
-        If FP_GetTextFromCell(objSHWork.Cells(1, 5)) = "スキーマ" Then
-            strOwner = FP_GetTextFromCell(objSHWork.Cells(1, 6))
+        If FP_GetTextFromCell(objSH.Cells(1, 5)) = "スキーマ" Then
+            strOwner = FP_GetTextFromCell(objSH.Cells(1, 6))
         End If
-        strTableID = FP_GetTextFromCell(objSHWork.Cells(3, 3))
+        strTableID = FP_GetTextFromCell(objSH.Cells(3, 3))
         For intColCnt = 6 To 11
             intLevelCount(intColCnt) = 0
         Next
@@ -711,7 +709,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
         objSW.WriteLine(String.Empty)
         strKeizoku = "/****** オブジェクト:  " _
                    & "Table [" & strOwner & "].[" & strTableID & "] " _
-                   & FP_GetTextFromCell(objSHWork.Cells(2, 3)) _
+                   & FP_GetTextFromCell(objSH.Cells(2, 3)) _
                    & " スクリプト日付: " & strTimeStamp _
                    & " ******/"
         objSW.WriteLine(strKeizoku)
@@ -720,21 +718,21 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
         objSW.WriteLine("CREATE TABLE [" & strOwner & "].[" & strTableID & "](")
         '---- 2006/01/19 登録順をデータベース登録順と一致させる処理を追加 ----
         ' 出力処理
-        intPriCnt = objSHWork.Range("$E$" & objSHWork.Rows.Count).End(-4162).Row
+        intRowMax = objSH.Range("$E$" & objSH.Rows.Count).End(-4162).Row
         '1.行数をカウントする
-        For intMemoCnt = 5 To intPriCnt
+        For intGyoIdx = 5 To intRowMax
             strKeizoku = vbTab & "["
-            strKeizoku = strKeizoku & FP_GetTextFromCell(objSHWork.Cells(intMemoCnt, 5))
+            strKeizoku = strKeizoku & FP_GetTextFromCell(objSH.Cells(intGyoIdx, 5))
             strKeizoku = strKeizoku & "] ["
 
-            strOBJ_NAME = FP_GetTextFromCell(objSHWork.Cells(intMemoCnt, 12))
+            strOBJ_NAME = FP_GetTextFromCell(objSH.Cells(intGyoIdx, 12))
             ' Relies on the check having matched every 属性 to a 設定 row. The index found here
             ' selects the size, decimals and default rules for the type.
-            For intGyoCnt = 0 To g_tblFieldTypeMAX
-                If g_tblFieldType(intGyoCnt).Name = strOBJ_NAME Then
+            For intTypeIdx = 0 To g_tblFieldTypeMAX
+                If g_tblFieldType(intTypeIdx).Name = strOBJ_NAME Then
                     Exit For
                 End If
-            Next intGyoCnt
+            Next intTypeIdx
             ' A type ending in "(MAX)" has its suffix moved outside the brackets, so
             ' "nvarchar(MAX)" becomes "[nvarchar](max)".
             If strOBJ_NAME.EndsWith("(MAX)") = False Then
@@ -742,10 +740,10 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
             Else
                 strKeizoku = strKeizoku & strOBJ_NAME.Replace("(MAX)", "](max)")
             End If
-            If g_tblFieldType(intGyoCnt).UseSize = True Then
-                strKeizoku = strKeizoku & "(" & FP_GetTextFromCell(objSHWork.Cells(intMemoCnt, 13))
-                If g_tblFieldType(intGyoCnt).UseAfinite = True Then
-                    strVALUE = FP_GetTextFromCell(objSHWork.Cells(intMemoCnt, 15))
+            If g_tblFieldType(intTypeIdx).UseSize = True Then
+                strKeizoku = strKeizoku & "(" & FP_GetTextFromCell(objSH.Cells(intGyoIdx, 13))
+                If g_tblFieldType(intTypeIdx).UseAfinite = True Then
+                    strVALUE = FP_GetTextFromCell(objSH.Cells(intGyoIdx, 15))
                     If strVALUE.Length <> 0 Then
                         strKeizoku = strKeizoku & ", " & strVALUE & ")"
                     Else
@@ -756,7 +754,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
                     strKeizoku = strKeizoku & ")"
                 End If
             End If
-            strVALUE = FP_GetTextFromCell(objSHWork.Cells(intMemoCnt, 18))
+            strVALUE = FP_GetTextFromCell(objSH.Cells(intGyoIdx, 18))
             If strVALUE.Length <> 0 Then
                 ' A collation in column R is emitted only when it starts with "Japanese_".
                 If strVALUE.StartsWith("Japanese_") Then
@@ -764,14 +762,14 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
                 End If
             End If
 
-            strVALUE = FP_GetTextFromCell(objSHWork.Cells(intMemoCnt, 14))
+            strVALUE = FP_GetTextFromCell(objSH.Cells(intGyoIdx, 14))
             ' "自動" becomes IDENTITY(1,1), "初期値" uses the type's default from the 設定 sheet, and
             ' "はい" means NOT NULL. Empty or "いいえ" means NULL. Any other value writes no
             ' nullability.
             If strVALUE = "自動" Then
                 strKeizoku = strKeizoku & " IDENTITY(1,1) NOT NULL"
             ElseIf strVALUE = "初期値" Then
-                strKeizoku = strKeizoku & " NOT NULL DEFAULT " & g_tblFieldType(intGyoCnt).DefaultValue
+                strKeizoku = strKeizoku & " NOT NULL DEFAULT " & g_tblFieldType(intTypeIdx).DefaultValue
             ElseIf strVALUE = "はい" Then
                 strKeizoku = strKeizoku & " NOT NULL"
             ElseIf strVALUE = String.Empty OrElse strVALUE = "いいえ" Then
@@ -782,7 +780,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
             objSW.WriteLine(strKeizoku)
 
             For intColCnt = 6 To 11
-                strVALUE = FP_GetTextFromCell(objSHWork.Cells(intMemoCnt, intColCnt))
+                strVALUE = FP_GetTextFromCell(objSH.Cells(intGyoIdx, intColCnt))
                 If strVALUE.Length <> 0 Then
                     If Integer.TryParse(strVALUE, intLevel) Then
                         ' Keeps the highest level per key column. Because the check forces levels
@@ -798,7 +796,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
         ' キー情報の処理
         If intLevelCount(6) Then
             objSW.WriteLine(" CONSTRAINT [PK_" & strTableID & "] PRIMARY KEY CLUSTERED (")
-            Call GP_ActionMode2_SUB2(objSW, objSH, 6, intLevelCount(6), intPriCnt)
+            Call GP_ActionMode2_SUB2(objSW, objSH, 6, intLevelCount(6), intRowMax)
             objSW.WriteLine(")WITH (PAD_INDEX  = OFF, STATISTICS_NORECOMPUTE  = OFF, IGNORE_DUP_KEY = OFF, ALLOW_ROW_LOCKS  = ON, ALLOW_PAGE_LOCKS  = ON) ON [PRIMARY]")
         End If
         objSW.WriteLine(") ON [PRIMARY]")
@@ -809,23 +807,20 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
         Dim blnExistIX As Boolean = False
         ' Columns G..K become nonclustered indexes IX_<table>_1 to IX_<table>_5. The suffix is the
         ' column number minus 6.
-        For intGyoCnt = 7 To 11
-            If intLevelCount(intGyoCnt) Then
+        For intColCnt = 7 To 11
+            If intLevelCount(intColCnt) Then
                 blnExistIX = True
-                intLevel = intGyoCnt - 6
-                strLevel = intLevel
-                objSW.WriteLine("CREATE NONCLUSTERED INDEX [IX_" & strTableID & "_" & strLevel & "] ON [" & strOwner & "].[" & strTableID & "] (")
-                Call GP_ActionMode2_SUB2(objSW, objSH, intGyoCnt, intLevelCount(intGyoCnt), intPriCnt)
+                intLevel = intColCnt - 6
+                objSW.WriteLine("CREATE NONCLUSTERED INDEX [IX_" & strTableID & "_" & intLevel & "] ON [" & strOwner & "].[" & strTableID & "] (")
+                Call GP_ActionMode2_SUB2(objSW, objSH, intColCnt, intLevelCount(intColCnt), intRowMax)
                 objSW.WriteLine(")WITH (PAD_INDEX  = OFF, STATISTICS_NORECOMPUTE  = OFF, SORT_IN_TEMPDB = OFF, IGNORE_DUP_KEY = OFF, DROP_EXISTING = OFF, ONLINE = OFF, ALLOW_ROW_LOCKS  = ON, ALLOW_PAGE_LOCKS  = ON) ON [PRIMARY]")
             End If
         Next
         If blnExistIX = True Then
             objSW.WriteLine("GO")
         End If
-        objSHWork = Nothing
     End Sub
 	Private Sub GP_ActionMode2_SUB2(ByRef objSW As StreamWriter, ByRef objSH As Object, ByVal COL As Integer, ByVal tblMAX As Integer, ByVal GYOMAX As Integer)
-		Dim objSHWork As Object = objSH
         ' Slots are indexed by key level, 1 to tblMAX, and slot 0 is never filled. The caller
         ' passes the highest level found in the column as tblMAX.
         Dim strTable(tblMAX) As String
@@ -833,10 +828,10 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
         Dim strVALUE As String
         Dim intLevel As Integer
         For intGyoCnt = 5 To GYOMAX
-			strVALUE = FP_GetTextFromCell(objSHWork.Cells(intGyoCnt, COL))
+			strVALUE = FP_GetTextFromCell(objSH.Cells(intGyoCnt, COL))
 			If strVALUE.Length <> 0 Then
 				If Integer.TryParse(strVALUE, intLevel) Then
-					strTable(intLevel) = FP_GetTextFromCell(objSHWork.Cells(intGyoCnt, 5))
+					strTable(intLevel) = FP_GetTextFromCell(objSH.Cells(intGyoCnt, 5))
 				End If
 			End If
 		Next
@@ -849,7 +844,6 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
 			objSW.WriteLine(vbTab & "[" & strTable(intGyoCnt) & "] ASC,")
 		Next
 		objSW.WriteLine(vbTab & "[" & strTable(intGyoCnt) & "] ASC")
-		objSHWork = Nothing
 	End Sub
     '===================================================================================================
     ' アクション・モード３
@@ -873,7 +867,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
                 intSheetCount = intSheetCount + 1
 				g_clsBatchProgress.ShowProgressValue(intSheetCount, "VB.NETプログラム用項目定義出力中．．．．" & objSH.Name, True, True)
 				With objSH
-					If .Name <> "設定" AndAlso .Name <> "原紙" AndAlso .Visible = True Then
+					If .Name <> g_cnsSH0 AndAlso .Name <> g_cnsSH1 AndAlso .Visible = True Then
 						Call GP_ActionMode3_SUB(objSH, strTableIdText, strFieldDefineText)
 					End If
 				End With
@@ -906,14 +900,13 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
         End Try
     End Function
     Private Sub GP_ActionMode3_SUB(ByRef objSH As Object, ByRef strTableIdText As String, ByRef strFieldDefineText As String)
-        Dim objSHWork As Object = objSH
         Dim strTableNameJPN As String
         Dim strTableName As String
         Dim intRowMax As Integer
 
         Dim strBuff As String
-        strTableName = FP_GetTextFromCell(objSHWork.Cells(3, 3))
-        strTableNameJPN = FP_GetTextFromCell(objSHWork.Cells(2, 3))
+        strTableName = FP_GetTextFromCell(objSH.Cells(3, 3))
+        strTableNameJPN = FP_GetTextFromCell(objSH.Cells(2, 3))
 
         strBuff = "    Friend Const g_cns" & strTableName & " As String = ""[" & strTableName & "]"""
         strTableIdText = strTableIdText & FP_JointInlineComm(strBuff, g_cnsCommPosNET, strTableNameJPN) & vbNewLine
@@ -926,13 +919,13 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
         ' value larger than the ID length throws ArgumentOutOfRangeException, which FP_ActionMode3
         ' catches.
         strBuff = "    Friend ReadOnly g_tblFld" & strTableName.Substring(g_intOmitKetasu) & "() As String = {""[" _
-                & FP_GetTextFromCell(objSHWork.Cells(5, 5)) _
+                & FP_GetTextFromCell(objSH.Cells(5, 5)) _
                 & "]"""
         ' Row 5 is always written as the first element, then rows 6 to the last used row in column
         ' E. This keeps the field-ID and type arrays the same length.
-        intRowMax = objSHWork.Range("$E$" & objSHWork.Rows.Count.ToString).End(-4162).Row
+        intRowMax = objSH.Range("$E$" & objSH.Rows.Count.ToString).End(-4162).Row
         For intGyoIdx As Integer = 6 To intRowMax
-            strBuff = strBuff & ", ""[" & FP_GetTextFromCell(objSHWork.Cells(intGyoIdx, 5)) & "]"""
+            strBuff = strBuff & ", ""[" & FP_GetTextFromCell(objSH.Cells(intGyoIdx, 5)) & "]"""
         Next
         strFieldDefineText = strFieldDefineText & strBuff & "}" & vbNewLine
 
@@ -941,16 +934,14 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
             strBuff = strBuff & ", " & FP_ActionMode3_SUB2(objSH, intGyoIdx)
         Next
         strFieldDefineText = strFieldDefineText & strBuff & "}" & vbNewLine
-        objSHWork = Nothing
     End Sub
     Private Function FP_ActionMode3_SUB2(ByRef objSH As Object, ByVal GYO As Integer) As String
         ' Any type not listed below keeps code 0, the same code as text. The codes match
         ' g_cnsCommentFieldType.
         Dim intResult As Integer = 0
-        Dim objSHWork As Object = objSH
         Dim strFieldType As String
         Dim blnOptionTIME As Boolean
-        strFieldType = FP_GetTextFromCell(objSHWork.Cells(GYO, 12))
+        strFieldType = FP_GetTextFromCell(objSH.Cells(GYO, 12))
         Select Case strFieldType
             Case "char", "varchar", "varchar(MAX)", "text", _
                 "nchar", "nvarchar", "nvarchar(MAX)", "ntext"
@@ -974,8 +965,8 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
         ' starting with "※シングル" or "※文字列変換".
         blnOptionTIME = (intResult = 0)         ' 文字&&文字列(要変換)なら判断の対象
         ' この指定で文字列(要変換)であることをチェック
-        If blnOptionTIME And (FP_GetTextFromCell(objSHWork.Cells(GYO, 17)).StartsWith("※シングル") OrElse _
-                              FP_GetTextFromCell(objSHWork.Cells(GYO, 17)).StartsWith("※文字列変換")) Then
+        If blnOptionTIME And (FP_GetTextFromCell(objSH.Cells(GYO, 17)).StartsWith("※シングル") OrElse _
+                              FP_GetTextFromCell(objSH.Cells(GYO, 17)).StartsWith("※文字列変換")) Then
             ' 文字列(要変換)時の処理
             intResult = 8
         Else
@@ -983,15 +974,14 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
             blnOptionTIME = (intResult = 5)
             ' A datetime (code 5) becomes time (code 6) when any name in B..D ends with 日時 or the
             ' field ID ends with _TIME, in any case.
-            If blnOptionTIME And (FP_GetTextFromCell(objSHWork.Cells(GYO, 2)).EndsWith("日時") OrElse _
-                                  FP_GetTextFromCell(objSHWork.Cells(GYO, 3)).EndsWith("日時") OrElse _
-                                  FP_GetTextFromCell(objSHWork.Cells(GYO, 4)).EndsWith("日時") OrElse _
-                                  FP_GetTextFromCell(objSHWork.Cells(GYO, 5)).ToUpper().EndsWith("_TIME")) Then
+            If blnOptionTIME And (FP_GetTextFromCell(objSH.Cells(GYO, 2)).EndsWith("日時") OrElse _
+                                  FP_GetTextFromCell(objSH.Cells(GYO, 3)).EndsWith("日時") OrElse _
+                                  FP_GetTextFromCell(objSH.Cells(GYO, 4)).EndsWith("日時") OrElse _
+                                  FP_GetTextFromCell(objSH.Cells(GYO, 5)).ToUpper().EndsWith("_TIME")) Then
                 intResult = 6
             End If
         End If
 
-        objSHWork = Nothing
         FP_ActionMode3_SUB2 = intResult.ToString()
     End Function
     '===================================================================================================
@@ -1017,7 +1007,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
                 intSheetCount = intSheetCount + 1
 				g_clsBatchProgress.ShowProgressValue(intSheetCount, "VBAプログラム用項目定義出力中．．．．" & objSH.Name, True, True)
 				With objSH
-					If .Name <> "設定" AndAlso .Name <> "原紙" AndAlso .Visible = True Then
+					If .Name <> g_cnsSH0 AndAlso .Name <> g_cnsSH1 AndAlso .Visible = True Then
 						Call GP_ActionMode4_SUB(objSH, strTableIdText, strFieldDefineText, strFieldArrayText)
 					End If
 				End With
@@ -1057,14 +1047,13 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
         End Try
     End Function
     Private Sub GP_ActionMode4_SUB(ByRef objSH As Object, ByRef strTableIdText As String, ByRef strFieldDefineText As String, ByRef strFieldArrayText As String)
-        Dim objSHWork As Object = objSH
         Dim strTableNameJPN As String
         Dim strTableName As String
         Dim intRowMax As Integer
 
         Dim strBuff As String
-        strTableName = FP_GetTextFromCell(objSHWork.Cells(3, 3))
-        strTableNameJPN = FP_GetTextFromCell(objSHWork.Cells(2, 3))
+        strTableName = FP_GetTextFromCell(objSH.Cells(3, 3))
+        strTableNameJPN = FP_GetTextFromCell(objSH.Cells(2, 3))
 
         strBuff = "Public Const g_cns" & strTableName & " As String = ""[" & strTableName & "]"""
         strTableIdText = strTableIdText & FP_JointInlineComm(strBuff, g_cnsCommPosVBA, strTableNameJPN) & vbNewLine
@@ -1085,11 +1074,11 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
                                 "    ' " & strTableNameJPN & " (" & strTableName & ")" & vbNewLine
 
         strBuff = "    g_tblFld" & strTableName.Substring(g_intOmitKetasu) & " = Array(""[" _
-                & FP_GetTextFromCell(objSHWork.Cells(5, 5)) _
+                & FP_GetTextFromCell(objSH.Cells(5, 5)) _
                 & "]"""
-        intRowMax = objSHWork.Range("$E$" & objSHWork.Rows.Count.ToString).End(-4162).Row
+        intRowMax = objSH.Range("$E$" & objSH.Rows.Count.ToString).End(-4162).Row
         For intGyoIdx As Integer = 6 To intRowMax
-            strBuff = strBuff & ", ""[" & FP_GetTextFromCell(objSHWork.Cells(intGyoIdx, 5)) & "]"""
+            strBuff = strBuff & ", ""[" & FP_GetTextFromCell(objSH.Cells(intGyoIdx, 5)) & "]"""
         Next
         strFieldArrayText = strFieldArrayText & strBuff & ")" & vbNewLine
 
@@ -1099,7 +1088,6 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
         Next
         strFieldArrayText = strFieldArrayText & strBuff & ")" & vbNewLine
 
-        objSHWork = Nothing
     End Sub
     '===================================================================================================
     ' アクション・モード５
@@ -1119,7 +1107,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
                 intSheetCount = intSheetCount + 1
 				g_clsBatchProgress.ShowProgressValue(intSheetCount, "連番と印刷範囲設定中．．．．" & objSH.Name, True, True)
 				With objSH
-					If .Name <> "設定" AndAlso .Name <> "原紙" AndAlso .Visible = True Then
+					If .Name <> g_cnsSH0 AndAlso .Name <> g_cnsSH1 AndAlso .Visible = True Then
 						' The sheet must be selected because ActiveWindow below refers to the
 						' active sheet's window.
 						.Select()
@@ -1184,7 +1172,7 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
                 intSheetCount = intSheetCount + 1
 				g_clsBatchProgress.ShowProgressValue(intSheetCount, "テーブル定義印刷中．．．．" & objSH.Name, True, True)
 				With objSH
-					If .Name <> "設定" AndAlso .Name <> "原紙" AndAlso .Visible = True Then
+					If .Name <> g_cnsSH0 AndAlso .Name <> g_cnsSH1 AndAlso .Visible = True Then
 						' PrintOut with no arguments uses Excel's current default printer and
 						' settings.
 						Call .PrintOut()

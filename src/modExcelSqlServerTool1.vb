@@ -22,7 +22,7 @@ Module modExcelSqlServerTool1
     Friend Const g_cnsMaru As String = "○"          '処理するより明確な◯記号
     Friend Const g_cnsBatsu As String = "×"         '処理するより明確な×記号
     Friend Const g_cnsNA As String = "-"            '該当項目なし
-    Friend Const g_cnsCOM As String = ","            'コメント文
+    Friend Const g_cnsCOM As String = ","            'カンマ(項目名称に使えない文字)
 
     '変数定義
     Friend g_tblFieldTypeMAX As Integer = -1  'フィールドタイプ配列の要素数
