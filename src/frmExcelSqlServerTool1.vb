@@ -29,11 +29,11 @@ Public Class frmExcelSqlServerTool1
         Set(ByVal strValue As String)
             ' The extension is lowered before comparing, so "Book.XLSX" gives ".xlsx" and is
             ' accepted. Any other extension is ignored here with no message.
-            Dim strExtent As String = IO.Path.GetExtension(strValue).ToLower
+            Dim strExtension As String = IO.Path.GetExtension(strValue).ToLower
 
-            If strExtent = ".xls" _
-            OrElse strExtent = ".xlsx" _
-            OrElse strExtent = ".xlsm" Then
+            If strExtension = g_cnsXLS _
+            OrElse strExtension = g_cnsXLSX _
+            OrElse strExtension = g_cnsXLSM Then
                 g_strBookFullname = strValue
                 ' The dialog opens later from Timer1_Tick, not inside this setter. Otherwise a
                 ' modal dialog would hold up the caller until it closed.
@@ -80,16 +80,16 @@ Public Class frmExcelSqlServerTool1
     '--------------------------------------------------------
     Private Sub Form_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
-            Dim strPasses() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
-            Dim strPass As String
+            Dim strPaths() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
+            Dim strPath As String
 
             ' Only the first dropped path that exists as a file is used, and any further files are
             ' dropped. A folder fails File.Exists. The extension is not checked until
             ' GP_ShowExcelMenu, which shows a message for non-Excel files.
-            For Each strPass In strPasses
-                If File.Exists(strPass) Then
+            For Each strPath In strPaths
+                If File.Exists(strPath) Then
                     'ドラッグされたExcel-Bookのチェックタイマーを開始する
-                    g_strBookFullname = strPass
+                    g_strBookFullname = strPath
                     ' Starting the timer lets the drop handler return at once. If the dialog
                     ' opened here, the drag source would wait until the modal dialog closed.
                     Timer1.Start()
@@ -267,8 +267,8 @@ Public Class frmExcelSqlServerTool1
 
 #Region "Myタイマーイベント処理"
     '========================================================
-    ' 機能：ドラッグ＆ドロップされたExvelBookの種類を調査し
-    '       Exvelメニュー用のダイアログを表示する
+    ' 機能：ドラッグ＆ドロップされたExcelBookの種類を調査し
+    '       Excelメニュー用のダイアログを表示する
     ' 引数：ARG1 - イベント発行オブジェクト
     '       ARG2 - イベント情報
     ' 戻値：なし
@@ -284,8 +284,8 @@ Public Class frmExcelSqlServerTool1
 
 #Region "メソッド"
     '========================================================
-    ' 機能：ドラッグ＆ドロップされたExvelBookの種類を調査し
-    '       Exvelメニュー用のダイアログを表示する
+    ' 機能：ドラッグ＆ドロップされたExcelBookの種類を調査し
+    '       Excelメニュー用のダイアログを表示する
     ' 引数：なし
     ' 戻値：なし
     '--------------------------------------------------------
@@ -296,9 +296,9 @@ Public Class frmExcelSqlServerTool1
 
         ' This check is repeated because the drag-drop and command-line paths only check
         ' File.Exists, not the extension.
-        If strExtension <> ".xls" AndAlso
-           strExtension <> ".xlsm" AndAlso
-           strExtension <> ".xlsx" Then
+        If strExtension <> g_cnsXLS AndAlso
+           strExtension <> g_cnsXLSM AndAlso
+           strExtension <> g_cnsXLSX Then
             strMessage = "指定されたファイルはExcelワークブックではありません。" & vbCrLf & strBook
             MessageBox2.DialogShow(Me, strMessage, g_cnsProgTitle,
                                    MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -330,7 +330,7 @@ Public Class frmExcelSqlServerTool1
     '----------------------------------------------------------------------------
     Private Function FP_MakeShortcut() As Boolean
         Dim strShortcutPathName As String =
-            System.IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.Desktop, "ExcelSQLServerツール.lnk")
+            System.IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.Desktop, g_cnsProgTitle & g_cnsExtLnk)
         Dim strTargetPathName As String = Application.ExecutablePath
         Dim strMessage As String 'メッセージ
 
