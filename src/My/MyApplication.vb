@@ -37,11 +37,10 @@ Partial Friend Class MyApplication
 			"Application Shut Down At " & Now.ToString)
 
 		' fatal
-		Dim objResult As DialogResult
 		Dim strBody As String = e.Exception.Source
 		Dim strMsg As String = e.Exception.Message
 		Dim strTitle As String = g_objTargetForm.Text
-		objResult = MessageBox2.DialogShow(g_objTargetForm,
+		MessageBox2.DialogShow(g_objTargetForm,
 				"システムエラー(例外)が発生しました。" & vbCrLf &
 				strMsg & vbCrLf &
 				strBody & vbCrLf &
