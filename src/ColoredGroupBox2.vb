@@ -70,7 +70,7 @@ Public Class ColoredGroupBox2
         End Set
     End Property
 #End Region
-#Region "Stamdart Properties"
+#Region "Standard Properties"
     ''' <summary>
     ''' A title font.
     ''' </summary>

@@ -9,7 +9,7 @@ Friend Class clsCheckNotUpdate
 	Implements IDisposable
 
 	Private g_objOwnerForm As Object = Nothing
-	Private g_cnsProgTitle As String = "未更新終了チェック"	'メッセージボックスのタイトル
+	Private g_strMsgTitle As String = "未更新終了チェック"	'メッセージボックスのタイトル
 	Private g_strFatalErrMSG As String = ""
 	Private g_swNotUpdate As Boolean = False		'更新したかどうか
 	Private g_swLockItem As Boolean = False		'処理中かどうか
@@ -26,7 +26,7 @@ Friend Class clsCheckNotUpdate
 		'first
 		g_objOwnerForm = objOwner
 		' The owner's caption replaces the default title for every prompt.
-		g_cnsProgTitle = objOwner.Text
+		g_strMsgTitle = objOwner.Text
 
 		'add_handler
 		GP_ControlsAddHandler(objOwner)
@@ -41,7 +41,7 @@ Friend Class clsCheckNotUpdate
 	End Sub
 	Protected Friend Sub Dispose(ByVal blnDisposing As Boolean)
 		If Not g_blnDisposed Then
-			If blnDisposing Then 'Release  unmenaged resources
+			If blnDisposing Then 'Release  unmanaged resources
 				handle.Dispose()
 				g_blnDisposed = True
 			End If
@@ -177,7 +177,7 @@ Friend Class clsCheckNotUpdate
 				g_strNotUpdateMSG_Tmp = String.Empty
 			End If
 			If MessageBox2.DialogShow(g_objOwnerForm,
-													strMsg, g_cnsProgTitle,
+													strMsg, g_strMsgTitle,
 													MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1
 			   ) <> DialogResult.Yes Then
 				' Any answer other than Yes keeps the form open.
