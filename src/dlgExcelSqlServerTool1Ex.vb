@@ -22,8 +22,8 @@ Partial Friend Class dlgExcelSqlServerTool1Ex
     ''' </summary>
     Private Const g_cnsCommentFieldType As String = "    ' フィールドタイプの配列(0=文字, 1=数値(整数), 2=数値(実数), 3=bit(Boolean), 5=日付, 6=時刻, 8=文字列(要変換), 9=他)"
     ''' <summary>
-    ''' Column at which FP_JointInlineComm starts inline comments in the VB.NET output; 182 is the
-    ''' same for VBA.
+    ''' Column at which FP_JointInlineComm starts inline comments in the VB.NET output;
+    ''' g_cnsCommPosVBA is the same for VBA.
     ''' </summary>
     Private Const g_cnsCommPosNET As Integer = 76
     Private Const g_cnsCommPosVBA As Integer = 68
